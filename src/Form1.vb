@@ -201,7 +201,6 @@ Public Class Form1
         ' btnDownload reads TodayDate, not the selection, so the picked day is copied into
         ' TodayDate here.
         MonthCalendar1.TodayDate = MonthCalendar1.SelectionRange.Start
-        MonthCalendar1.SetDate(MonthCalendar1.SelectionRange.Start)
         MonthCalendar1.Refresh()
 
     End Sub
@@ -210,7 +209,6 @@ Public Class Form1
     Private Sub MonthCalendar2_DateChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DateRangeEventArgs) Handles MonthCalendar2.DateChanged
         Dialog1.ShowDialog()
         MonthCalendar2.TodayDate = MonthCalendar2.SelectionRange.Start
-        MonthCalendar2.SetDate(MonthCalendar2.SelectionRange.Start)
         MonthCalendar2.Refresh()
 
     End Sub

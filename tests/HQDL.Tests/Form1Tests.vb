@@ -1,0 +1,134 @@
+' Drives Form1 as a user does: its buttons are clicked, and each Dialog1, file dialog and message
+' box that it opens is answered by a timer, which ticks inside their modal loops.
+Public Class Form1Tests
+    Implements IDisposable
+
+    Private WithEvents answerer As New Timer With {.Interval = 100, .Enabled = True}
+    Private form As New Form1
+    Private dialogs As Integer
+    Private messages As New List(Of String)
+    ' The path that the next file or folder dialog accepts; Nothing cancels it.
+    Private chosen As String
+
+    Public Sub New()
+        form.Show()
+        dialogs = 0
+    End Sub
+
+    Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs) Handles answerer.Tick
+        For Each shown As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If TypeOf shown Is Dialog1 Then
+                dialogs += 1
+                DirectCast(shown, Dialog1).OK_Button.PerformClick()
+            ElseIf shown.Modal Then
+                messages.Add(shown.Text)
+                If chosen Is Nothing Then
+                    shown.Close()
+                Else
+                    For Each tree In shown.Controls.OfType(Of TreeView)()
+                        ' The folder tree is opened as a user would, down from My Computer.
+                        Dim node = tree.Nodes(0)
+                        Dim steps As New List(Of String) From {chosen}
+                        While Path.GetDirectoryName(steps(0)) IsNot Nothing
+                            steps.Insert(0, Path.GetDirectoryName(steps(0)))
+                        End While
+                        steps.Insert(0, "MyComputer://")
+                        For Each folder In steps
+                            node.Expand()
+                            node = node.Nodes.Cast(Of TreeNode).First(Function(n) n.Tag = folder)
+                        Next
+                        tree.SelectedNode = node
+                    Next
+                    shown.AcceptButton.PerformClick()
+                End If
+            End If
+        Next
+    End Sub
+
+    Private Function Log() As String()
+        Return form.txtConsole.Text.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        answerer.Dispose()
+        form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub StartOpensForm1AYearBackWithDialog1Once()
+        Dim started As Form1 = Nothing
+        AddHandler answerer.Tick, Sub()
+                                      For Each shown In Application.OpenForms.OfType(Of Form1).Where(Function(f) f.Visible AndAlso f IsNot form).ToList()
+                                          started = shown
+                                          shown.Close()
+                                      Next
+                                  End Sub
+        Call New Global.HQDL.My.MyApplication().Run({})
+        Assert.Equal("HQDL - Historical Quotes DownLoader", started.Text)
+        Assert.Equal(Today.AddYears(-1), started.MonthCalendar1.TodayDate)
+        Assert.Equal(1, dialogs)
+    End Sub
+
+    <Fact>
+    Public Sub AddTakesTheTypedSymbolAndNothingWhenEmpty()
+        form.txtSymbolAdd.Text = "IBM"
+        form.AcceptButton.PerformClick()
+        form.btnAdd.PerformClick()
+        Assert.Equal({"IBM"}, form.lstSymbols.Items.Cast(Of String))
+        Assert.Equal("", form.txtSymbolAdd.Text)
+        Assert.Equal({"Added: IBM"}, Log())
+    End Sub
+
+    <Fact>
+    Public Sub RemoveTakesTheSelectedSymbolAndNothingWhenNoneIsSelected()
+        form.lstSymbols.Items.AddRange({"IBM", "MSFT"})
+        form.btnRemove.PerformClick()
+        form.lstSymbols.SelectedIndex = 1
+        form.btnRemove.PerformClick()
+        Assert.Equal({"IBM"}, form.lstSymbols.Items.Cast(Of String))
+        Assert.Equal({"Removing: MSFT"}, Log())
+    End Sub
+
+    <Fact>
+    Public Sub LoadListAddsEachNonEmptyLineOfTheChosenFile()
+        chosen = Path.GetTempFileName()
+        File.WriteAllLines(chosen, {"IBM", "", "MSFT"})
+        form.OpenFileDialog1.FileName = chosen
+        form.btnLoadList.PerformClick()
+        Assert.Equal({"IBM", "MSFT"}, form.lstSymbols.Items.Cast(Of String))
+        Assert.Equal({"Adding Symbols from: " & chosen}, Log())
+        Assert.Equal(1, dialogs)
+        File.Delete(chosen)
+    End Sub
+
+    <Fact>
+    Public Sub SaveToTakesTheChosenFolderAndCancelClearsIt()
+        chosen = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+        form.btnSaveTo.PerformClick()
+        Assert.Equal(chosen, form.txtSaveTo.Text)
+        Assert.Equal({"Symbols will be saved to: " & chosen}, Log())
+        Directory.Delete(chosen)
+        chosen = Nothing
+        form.btnSaveTo.PerformClick()
+        Assert.Equal("", form.txtSaveTo.Text)
+        Assert.Equal("Read Only", messages.Last())
+        Assert.Equal(2, dialogs)
+    End Sub
+
+    <Fact>
+    Public Sub DatePickOnEitherCalendarSetsItsTodayDateWithDialog1Once()
+        form.MonthCalendar1.SetDate(#3/2/2026#)
+        Assert.Equal(#3/2/2026#, form.MonthCalendar1.TodayDate)
+        Assert.Equal(1, dialogs)
+        form.MonthCalendar2.SetDate(#3/9/2026#)
+        Assert.Equal(#3/9/2026#, form.MonthCalendar2.TodayDate)
+        Assert.Equal(2, dialogs)
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsDialog1()
+        form.btnFormat.PerformClick()
+        Assert.Equal(1, dialogs)
+    End Sub
+
+End Class
