@@ -10,6 +10,13 @@ Public Class Form1Tests
     ' The path that the next file or folder dialog accepts; Nothing cancels it.
     Private chosen As String
 
+    Shared Sub New()
+        ' The quotes server's stand-in, reached through http_proxy as in the README's start command.
+        Dim server As New Threading.Thread(Sub() QuoteServer.Main({"8765"})) With {.IsBackground = True}
+        server.Start()
+        Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:8765")
+    End Sub
+
     Public Sub New()
         form.Show()
         dialogs = 0
@@ -123,6 +130,37 @@ Public Class Form1Tests
         form.MonthCalendar2.SetDate(#3/9/2026#)
         Assert.Equal(#3/9/2026#, form.MonthCalendar2.TodayDate)
         Assert.Equal(2, dialogs)
+    End Sub
+
+    <Fact>
+    Public Sub DownloadWritesACsvForEachKnownSymbolOverThePickedRange()
+        Dim folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+        File.WriteAllText(Path.Combine(folder, "ZZZZ.csv"), "")
+        form.txtSaveTo.Text = folder
+        form.lstSymbols.Items.AddRange({"IBM", "ZZZZ", "MSFT"})
+        form.MonthCalendar1.SetDate(#12/26/2025#)
+        form.MonthCalendar2.SetDate(#1/6/2026#)
+        form.btnDownload.PerformClick()
+        Dim weekdays = {"2026-01-06", "2026-01-05", "2026-01-02", "2026-01-01", "2025-12-31", "2025-12-30", "2025-12-29", "2025-12-26"}
+        For Each symbol In {"IBM", "MSFT"}
+            Assert.Equal(weekdays, File.ReadAllLines(Path.Combine(folder, symbol & ".csv")).Skip(1).Select(Function(row) row.Split(","c)(0)))
+        Next
+        Assert.False(File.Exists(Path.Combine(folder, "ZZZZ.csv")))
+        Assert.Equal({"Downloading: IBM ... Done.", "Downloading: ZZZZ ... ERROR. Going to Delete ...  Done.",
+                      "Downloading: MSFT ... Done.", "Downloading Finished."}, Log())
+        Assert.Equal(3, dialogs)
+        Directory.Delete(folder, True)
+    End Sub
+
+    <Fact>
+    Public Sub DownloadWithNoFolderOrNoSymbolsFetchesNothing()
+        form.lstSymbols.Items.Add("IBM")
+        form.btnDownload.PerformClick()
+        form.lstSymbols.Items.Clear()
+        form.txtSaveTo.Text = Path.GetTempPath()
+        form.btnDownload.PerformClick()
+        Assert.Equal({"Missing Information", "Missing Information"}, messages)
+        Assert.Empty(Log())
     End Sub
 
     <Fact>
