@@ -15,6 +15,11 @@ Public Class Form1Tests
         Dim server As New Threading.Thread(Sub() QuoteServer.Main({"8765"})) With {.IsBackground = True}
         server.Start()
         Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:8765")
+        ' Waits for its first answer, which also readies Mono's web classes within Download's
+        ' 1000 ms timeout.
+        Using client As New Net.WebClient
+            client.DownloadString("http://ichart.finance.yahoo.com/table.csv?s=IBM&a=01&b=02&c=2026&d=01&e=02&f=2026")
+        End Using
     End Sub
 
     Public Sub New()
@@ -98,14 +103,16 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub LoadListAddsEachNonEmptyLineOfTheChosenFile()
-        chosen = Path.GetTempFileName()
+        ' A folder of its own, as Mono's file dialog can hang on closing over a folder of images.
+        Dim folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+        chosen = Path.Combine(folder, "symbols.txt")
         File.WriteAllLines(chosen, {"IBM", "", "MSFT"})
         form.OpenFileDialog1.FileName = chosen
         form.btnLoadList.PerformClick()
         Assert.Equal({"IBM", "MSFT"}, form.lstSymbols.Items.Cast(Of String))
         Assert.Equal({"Adding Symbols from: " & chosen}, Log())
         Assert.Equal(1, dialogs)
-        File.Delete(chosen)
+        Directory.Delete(folder, True)
     End Sub
 
     <Fact>
