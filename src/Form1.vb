@@ -165,7 +165,7 @@ Public Class Form1
         If dr = DialogResult.OK And IsDirReadOnly(dlg.SelectedPath) = False Then
             txtSaveTo.Text = dlg.SelectedPath
             txtConsole.Text = txtConsole.Text & "Symbols will be saved to: " & dlg.SelectedPath & vbCrLf
-        Else
+        ElseIf dr = DialogResult.OK Then
             MsgBox("Cannot save to a read-only folder.", MsgBoxStyle.Critical, "Read Only")
             txtSaveTo.Text = ""
             dlg.SelectedPath = ""

@@ -116,17 +116,17 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub SaveToTakesTheChosenFolderAndCancelClearsIt()
-        chosen = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+    Public Sub SaveToTakesTheChosenFolderAndCancelKeepsIt()
+        Dim folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+        chosen = folder
         form.btnSaveTo.PerformClick()
-        Assert.Equal(chosen, form.txtSaveTo.Text)
-        Assert.Equal({"Symbols will be saved to: " & chosen}, Log())
-        Directory.Delete(chosen)
         chosen = Nothing
         form.btnSaveTo.PerformClick()
-        Assert.Equal("", form.txtSaveTo.Text)
-        Assert.Equal("Read Only", messages.Last())
+        Assert.Equal(folder, form.txtSaveTo.Text)
+        Assert.Equal({"Symbols will be saved to: " & folder}, Log())
+        Assert.DoesNotContain("Read Only", messages)
         Assert.Equal(2, dialogs)
+        Directory.Delete(folder)
     End Sub
 
     <Fact>
