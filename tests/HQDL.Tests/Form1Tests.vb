@@ -117,7 +117,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub SaveToTakesTheChosenFolderAndCancelKeepsIt()
-        Dim folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+        Dim folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
         chosen = folder
         form.btnSaveTo.PerformClick()
         chosen = Nothing
