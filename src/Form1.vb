@@ -7,11 +7,11 @@ Public Class Form1
 
     End Sub
 
-    Private Sub ListBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstSymbols.SelectedIndexChanged
+    Private Sub lstSymbols_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstSymbols.SelectedIndexChanged
 
     End Sub
 
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemove.Click
+    Private Sub btnRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemove.Click
         ' SelectedIndex is -1 when nothing is selected, and then nothing is removed.
         If lstSymbols.SelectedIndex >= 0 And lstSymbols.SelectedIndex <= lstSymbols.Items.Count Then
             ' The item is logged before RemoveAt, while SelectedItem still refers to it.
@@ -20,7 +20,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDownload.Click
+    Private Sub btnDownload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDownload.Click
 
         Dialog1.ShowDialog()
 
@@ -111,7 +111,7 @@ Public Class Form1
 
 
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLoadList.Click
+    Private Sub btnLoadList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLoadList.Click
 
         Dialog1.ShowDialog()
 
@@ -138,7 +138,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
+    Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
 
         ' Text is added untrimmed, and a symbol already in the list is added again.
         If txtSymbolAdd.Text <> "" Then
