@@ -39,7 +39,7 @@ Partial Class Form1
         Me.MonthCalendar1 = New System.Windows.Forms.MonthCalendar
         Me.MonthCalendar2 = New System.Windows.Forms.MonthCalendar
         Me.Label4 = New System.Windows.Forms.Label
-        Me.btnFormat = New System.Windows.Forms.Button
+        Me.btnAbout = New System.Windows.Forms.Button
         Me.SuspendLayout()
         '
         'btnDownload
@@ -180,14 +180,14 @@ Partial Class Form1
         Me.Label4.TabIndex = 14
         Me.Label4.Text = "To"
         '
-        'btnFormat
+        'btnAbout
         '
-        Me.btnFormat.Location = New System.Drawing.Point(475, 26)
-        Me.btnFormat.Name = "btnFormat"
-        Me.btnFormat.Size = New System.Drawing.Size(75, 23)
-        Me.btnFormat.TabIndex = 17
-        Me.btnFormat.Text = "About"
-        Me.btnFormat.UseVisualStyleBackColor = True
+        Me.btnAbout.Location = New System.Drawing.Point(475, 26)
+        Me.btnAbout.Name = "btnAbout"
+        Me.btnAbout.Size = New System.Drawing.Size(75, 23)
+        Me.btnAbout.TabIndex = 17
+        Me.btnAbout.Text = "About"
+        Me.btnAbout.UseVisualStyleBackColor = True
         '
         'Form1
         '
@@ -195,7 +195,7 @@ Partial Class Form1
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(562, 531)
-        Me.Controls.Add(Me.btnFormat)
+        Me.Controls.Add(Me.btnAbout)
         Me.Controls.Add(Me.Label4)
         Me.Controls.Add(Me.MonthCalendar2)
         Me.Controls.Add(Me.MonthCalendar1)
@@ -237,6 +237,6 @@ Partial Class Form1
     Friend WithEvents MonthCalendar1 As System.Windows.Forms.MonthCalendar
     Friend WithEvents MonthCalendar2 As System.Windows.Forms.MonthCalendar
     Friend WithEvents Label4 As System.Windows.Forms.Label
-    Friend WithEvents btnFormat As System.Windows.Forms.Button
+    Friend WithEvents btnAbout As System.Windows.Forms.Button
 
 End Class

@@ -213,7 +213,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub btnFormat_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnFormat.Click
+    Private Sub btnAbout_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAbout.Click
         Dialog1.ShowDialog()
     End Sub
 

@@ -172,7 +172,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub AboutShowsDialog1()
-        form.btnFormat.PerformClick()
+        form.btnAbout.PerformClick()
         Assert.Equal(1, dialogs)
     End Sub
 
