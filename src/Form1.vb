@@ -59,7 +59,6 @@ Public Class Form1
         End If
 
         If txtSaveTo.Text <> "" And lstSymbols.Items.Count > 0 Then
-            Dim mystring As String
             Dim myURL As String
             Dim myPath As String
             lstSymbols.Enabled = False 'So that other forms cannot be accessed while downloading the files is in progress.
@@ -86,7 +85,6 @@ Public Class Form1
                         True)
                 Catch ex As Exception
                     txtConsole.Text = txtConsole.Text & " ERROR. Going to Delete ... "
-                    mystring = myPath
                     ' On failure the file at myPath is removed, whether this attempt or an earlier
                     ' run wrote it.
                     If File.Exists(myPath) Then
